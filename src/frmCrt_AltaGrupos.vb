@@ -1,0 +1,3 @@
+Public Class frmCrt_AltaGrupos
+    Inherits Form
+End Class

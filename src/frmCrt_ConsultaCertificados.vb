@@ -1,0 +1,3 @@
+Public Class frmCrt_ConsultaCertificados
+    Inherits Form
+End Class

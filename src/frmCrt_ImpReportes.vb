@@ -1,0 +1,3 @@
+Public Class frmCrt_ImpReportes
+    Inherits Form
+End Class

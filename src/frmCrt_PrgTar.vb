@@ -1,0 +1,3 @@
+Public Class frmCrt_PrgTar
+    Inherits Form
+End Class
