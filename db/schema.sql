@@ -80,5 +80,5 @@ CREATE VIEW vwGpo AS
 
 -- Renglones de una instalación nueva
 INSERT INTO CerPrm VALUES ('0001', 'EMPRESA DE PRUEBA', '123456', '127.0.0.1', '2525', '1',
-    'certificados@localhost', '', '', 1024, 768, repeat('0', 100), NULL);
+    'certificados@localhost', '', '', 1280, 1024, repeat('0', 100), NULL);
 INSERT INTO CerGpo VALUES ('000', 'GRUPO 000');
