@@ -43,7 +43,7 @@ servicios() {
   fi
   if [ -n "$smtp" ] && ! escucha "$smtp"; then
     mkdir -p /tmp/jaltazo-correo
-    nohup python3 -m aiosmtpd -n -l "127.0.0.1:$smtp" -c aiosmtpd.handlers.Mailbox /tmp/jaltazo-correo \
+    nohup /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$smtp" -c aiosmtpd.handlers.Mailbox /tmp/jaltazo-correo \
       >/tmp/jaltazo-smtp.log 2>&1 &
     esperar "$smtp"
   fi
