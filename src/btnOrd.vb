@@ -946,6 +946,7 @@ Public Class btnOrd
         'Lee los datos del Grupo             
         Try
             bolExisteGpo = False
+            lblGrupo.Text = ""
 
             cnnBDGpo.ConnectionString = modstrcnnBDCer
             cnnBDGpo.Open()
