@@ -699,12 +699,14 @@ Public Class frmCrt_AltaMovimientos
                 davCdx = dasCdx.Tables("tblGrid").DefaultView
                 grdCdx.DataSource = davCdx
 
+                ' Mono's DataGrid cannot put its cursor in an empty view, and after trying it no longer
+                ' moves it at all, so an empty view is left alone.
                 Try
-                    grdCdx.CurrentRowIndex = davCdx.Count - 1
+                    If davCdx.Count > 0 Then grdCdx.CurrentRowIndex = davCdx.Count - 1
                 Catch ex As Exception
                 End Try
                 ' After the fill, the cursor sits on the last row, the newest in the view's order.
-                If grdCdx.CurrentRowIndex <> (-1) Then
+                If grdCdx.CurrentRowIndex <> (-1) And davCdx.Count > 0 Then
                     grdCdx.Select(grdCdx.CurrentRowIndex)
                 End If
 
