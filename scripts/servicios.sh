@@ -1,13 +1,14 @@
 #!/usr/bin/env bash
 # Instala lo que hace falta en Debian y levanta los servicios del programa:
-# PostgreSQL con la base de datos, el sustituto de SQL Server (stubs/SqlServer) y el servidor SMTP.
+# PostgreSQL con la base de datos, el sustituto de SQL Server (stubs/SqlServer), el servidor SMTP
+# y una impresora PDF de CUPS (la vista previa de Mono pide una impresora instalada).
 # Uso: source scripts/servicios.sh; servicios BASE PUERTO_SQL PUERTO_SMTP [nueva]
 set -e
 RAIZ="$(cd "$(dirname "${BASH_SOURCE[0]}")/.." && pwd)"
 
 instalar() {
   local falta=""
-  for p in mono-complete libgdiplus xvfb xauth python3-aiosmtpd postgresql; do
+  for p in mono-complete libgdiplus xvfb xauth python3-aiosmtpd postgresql cups printer-driver-cups-pdf; do
     dpkg -s "$p" >/dev/null 2>&1 || falta="$falta $p"
   done
   if [ -n "$falta" ]; then
@@ -23,6 +24,9 @@ esperar() { for _ in $(seq 1 60); do escucha "$1" && return 0; sleep 0.5; done; 
 servicios() {
   local bd=$1 sql=$2 smtp=$3 nueva=$4
   instalar
+  pgrep -x cupsd >/dev/null || cupsd
+  for _ in $(seq 1 20); do lpstat -r >/dev/null 2>&1 && break; sleep 0.5; done
+  lpstat -p PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd; lpadmin -d PDF; } 2>/dev/null
   local ver; ver=$(ls /etc/postgresql | sort -n | tail -1)
   pg_ctlcluster "$ver" main start 2>/dev/null || true
   esperar 5432
