@@ -56,7 +56,9 @@ Public Module Pantalla
             Atendidas.Add(f)
             If f.GetType().Name = "MessageBoxForm" Then Mensajes.Add(TextoMensaje(f))
             If Respuestas.Count > 0 Then
-                Respuestas.Dequeue()(f)
+                ' Fuera del reloj, para que un diálogo que abra la respuesta también se conteste
+                Dim accion As Action(Of Form) = Respuestas.Dequeue()
+                f.BeginInvoke(Sub() accion(f))
             Else
                 f.DialogResult = DialogResult.Cancel
             End If
