@@ -46,7 +46,7 @@ servicios() {
     esperar "$sql"
   fi
   if [ -n "$smtp" ] && ! escucha "$smtp"; then
-    mkdir -p /tmp/jaltazo-correo
+    mkdir -p /tmp/jaltazo-correo/cur /tmp/jaltazo-correo/new /tmp/jaltazo-correo/tmp
     nohup /usr/bin/python3 -m aiosmtpd -n -l "127.0.0.1:$smtp" -c aiosmtpd.handlers.Mailbox /tmp/jaltazo-correo \
       >/tmp/jaltazo-smtp.log 2>&1 &
     esperar "$smtp"

@@ -1359,7 +1359,7 @@ Public Class btnOrd
                         .CC.Add(mCopia)
                     End If
                     .Subject = "Certificado emitido por " + modNombreEmpresa
-                    .Body = "Se envía certificado " + strNumCer + " " + strNomCer
+                    .Body = "Se envía certificado " + strCodBar + " " + strNomCer
 
                     bolEmail = False
                     mRep = Mid(CurDir, 1, 2) + "\SierraDocs\QRcode_CertSierra.jpg"
