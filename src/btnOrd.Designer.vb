@@ -432,6 +432,7 @@ Partial Class btnOrd
         Me.nudMax.RightToLeft = System.Windows.Forms.RightToLeft.Yes
         Me.nudMax.Size = New System.Drawing.Size(41, 20)
         Me.nudMax.TabIndex = 149
+        Me.nudMax.Visible = False
         Me.ToolTip1.SetToolTip(Me.nudMax, "Certificados")
         Me.nudMax.Value = New Decimal(New Integer() {1, 0, 0, 0})
         '
@@ -446,6 +447,7 @@ Partial Class btnOrd
         Me.btnAltAut.Text = "Alta"
         Me.ToolTip1.SetToolTip(Me.btnAltAut, "Alta automática de certificados")
         Me.btnAltAut.UseVisualStyleBackColor = True
+        Me.btnAltAut.Visible = False
         '
         'GroupBox1
         '

@@ -1124,6 +1124,8 @@ Public Class btnOrd
                 datFec = Now.Date
             End Try
 
+            strFechaG = Format(datFec, "yyyyMMdd HH:mm:ss").ToString
+
             Leer_Cliente2()
             'Si ya existe el vip, solo actualiza cardex
             If bolExisteVip Then
@@ -1135,8 +1137,6 @@ Public Class btnOrd
             Else
 
                 'Alta de Cliente Vip
-                strFechaG = Format(datFec, "yyyyMMdd HH:mm:ss").ToString
-
                 strCli = "INSERT INTO CerCer VALUES (" +
                             PreparaStr(strNumCer) + "," +
                             PreparaStr("") + "," +

@@ -123,7 +123,7 @@ Public Module Pantalla
 
     ' Deja la base de datos como la de una instalación nueva
     Public Sub Limpiar()
-        Ejecutar("DELETE FROM CerCdx") : Ejecutar("DELETE FROM CerCer") : Ejecutar("DELETE FROM CerSeg")
+        Ejecutar("DELETE FROM CerCdx") : Ejecutar("DELETE FROM CerCer") : Ejecutar("DELETE FROM CerSeg") : Ejecutar("DELETE FROM CerFol")
         Ejecutar("DELETE FROM CerGpo WHERE CerGpo_Cve <> '000'")
     End Sub
 
