@@ -265,7 +265,8 @@ Public Class btnOrd
     End Sub
     Private Sub grdCli_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdCli.MouseClick
         'Evento que sucede al dar clic un renglón del gridview
-        If grdCli.CurrentRowIndex <> -1 Then
+        ' (Mono's DataGrid keeps row 0 as current in an empty view, so the count is checked too)
+        If grdCli.CurrentRowIndex <> -1 And davCli.Count > 0 Then
             grdCli.Select(grdCli.CurrentRowIndex)
             'Rutina para que solo se dispare el evento con clic en celda y no en division de columnas
             txtClaveVip.Text = davCli(grdCli.CurrentRowIndex).Item("aCve").ToString.Trim()
@@ -785,6 +786,8 @@ Public Class btnOrd
 
                 davCli = New DataView()
                 davCli = dasCli.Tables("tabCli").DefaultView
+                ' Without the new-row place, Mono's DataGrid opens no edit cell in an empty view.
+                davCli.AllowNew = False
 
                 grdCli.DataSource = davCli
             End If

@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 Public Class frmCrt_AltaMovAut
     Inherits Form
 
-    Friend WithEvents grdCer As New DataGrid
+    Friend WithEvents grdCer As New DataGridView
     Friend WithEvents ToolStrip1 As New ToolStrip
     Friend WithEvents CompraToolStripButton As New ToolStripButton("&Compra")
     Friend lblReg As New Label
@@ -16,7 +16,9 @@ Public Class frmCrt_AltaMovAut
         ClientSize = New Size(480, 420)
         grdCer.SetBounds(8, 48, 464, 340)
         grdCer.ReadOnly = True
-        grdCer.CaptionVisible = False
+        grdCer.AllowUserToAddRows = False
+        grdCer.RowHeadersVisible = False
+        grdCer.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         lblReg.SetBounds(420, 394, 50, 18)
         ToolStrip1.Items.Add(CompraToolStripButton)
         Controls.AddRange(New Control() {grdCer, lblReg, ToolStrip1})

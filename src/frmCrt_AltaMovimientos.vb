@@ -405,14 +405,14 @@ Public Class frmCrt_AltaMovimientos
 
     End Sub
     Private Sub grdCdx_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.Click
-        If grdCdx.CurrentRowIndex <> (-1) Then
+        If grdCdx.CurrentRowIndex <> (-1) And davCdx.Count > 0 Then
             grdCdx.Select(grdCdx.CurrentRowIndex)
         End If
     End Sub
 
     Private Sub grdCdx_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.DoubleClick
 
-        If grdCdx.CurrentRowIndex <> (-1) Then
+        If grdCdx.CurrentRowIndex <> (-1) And davCdx.Count > 0 Then
 
             bolExisteMov = True
             grdCdx.Select(grdCdx.CurrentRowIndex)              'selecciona la fila
@@ -697,6 +697,8 @@ Public Class frmCrt_AltaMovimientos
             If Not dasCdx Is Nothing Then
                 davCdx = New DataView
                 davCdx = dasCdx.Tables("tblGrid").DefaultView
+                ' Without the new-row place, Mono's DataGrid opens no edit cell in an empty view.
+                davCdx.AllowNew = False
                 grdCdx.DataSource = davCdx
 
                 ' Mono's DataGrid cannot put its cursor in an empty view, and after trying it no longer

@@ -33,7 +33,7 @@ Public Class frmCrt_ConsultaCertificados
     End Sub
 
     Private Sub grdCer_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCer.DoubleClick
-        If grdCer.CurrentRowIndex <> -1 Then
+        If grdCer.CurrentRowIndex <> -1 And davCer.Count > 0 Then
             Asigna_campos()
             Me.Close()
         End If
@@ -60,6 +60,7 @@ Public Class frmCrt_ConsultaCertificados
             dapCer.Fill(dasCer, "tabCer")
             davCer = dasCer.Tables("tabCer").DefaultView
             davCer.Sort = "aOrd"
+            davCer.AllowNew = False
             grdCer.DataSource = davCer
         Catch ex As Exception
             MessageBox.Show("Error al exhibir grid: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -188,6 +188,17 @@ Public Class CertificadosTests
     End Sub
 
     <Fact>
+    Public Sub UnClicEnElGridVacioNoCargaNada()
+        Correr(Sub()
+                   Dim frm = Abrir()
+                   frm.grdCli.Focus()
+                   Evento(frm.grdCli, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
+                   Assert.Equal("", frm.txtClaveVip.Text)
+                   Assert.True(frm.txtClaveVip.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ConsultarCertificadosCargaElElegido()
         Correr(Sub()
                    Limpiar()

@@ -47,6 +47,20 @@ Public Class MovimientosTests
     End Sub
 
     <Fact>
+    Public Sub ClicYDobleClicEnElGridVacioNoEditanNada()
+        Correr(Sub()
+                   Limpiar()
+                   Dim frm As New frmCrt_AltaMovimientos
+                   frm.Show() : Esperar()
+                   frm.grdCdx.Focus()
+                   Evento(frm.grdCdx, "OnClick", EventArgs.Empty)
+                   Evento(frm.grdCdx, "OnDoubleClick", EventArgs.Empty)
+                   Assert.False(frm.BorrarToolStripButton.Enabled)
+                   Assert.Empty(Mensajes)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ConsultaCertificadosCargaElElegido()
         Correr(Sub()
                    Limpiar()
