@@ -70,7 +70,7 @@ Public Class frmCrt_AltaGrupos
             Return cmdGpo.ExecuteNonQuery()
         Catch ex As Exception
             MessageBox.Show("Error al actualizar datos: " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Return 0
+            Return Nothing
         Finally
             cnnBDGpo.Close()
         End Try

@@ -3,13 +3,6 @@ Imports JaltaZo
 ' btnOrd, "Alta de certificados"
 Public Class CertificadosTests
 
-    Private Function Abrir() As btnOrd
-        Limpiar()
-        Dim frm As New btnOrd
-        frm.Show() : Esperar()
-        Return frm
-    End Function
-
     Private Sub Capturar(frm As btnOrd, clave As String)
         frm.txtClaveVip.Text = clave
         Tecla(frm.txtClaveVip, Keys.Enter)
@@ -22,7 +15,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub LaClaveCapturadaCargaElCertificadoExistente()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Ejecutar("INSERT INTO CerGpo VALUES ('001', 'EMPLEADOS')")
                    Ejecutar("INSERT INTO CerCer VALUES ('1111222233334444', 'JUAN PEREZ', '20261201', '001', 'juan@localhost', @p0, 150.5, '1234')", "1" & StrDup(99, "0"))
                    Capturar(frm, "1111222233334444")
@@ -41,7 +34,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub LasBandasDeTarjetaDanLaClave()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Capturar(frm, ";1234567890123456?")
                    Assert.Equal("1234567890123456", frm.txtClaveVip.Text)
                    frm.NuevoToolStripButton.PerformClick()
@@ -57,7 +50,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub UnaClaveNoNumericaSeRechazaYUnaVaciaSeSenala()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Capturar(frm, "12AB")
                    Assert.Equal({"Certificado no válido."}, Mensajes)
                    Assert.Equal("", frm.txtClaveVip.Text)
@@ -70,7 +63,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub GuardarDaDeAltaUnCertificadoNuevoYLoRegistraEnLaBitacora()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Capturar(frm, "5555666677778888")
                    frm.ctxtNombre.Text = "MARIA LOPEZ"
                    frm.ctxtClaveGrupo.Text = "000"
@@ -94,7 +87,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub GuardarModificaElCertificadoCargado()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Certificado("1000000000000001", "ALFA")
                    Capturar(frm, "1000000000000001")
                    frm.ctxtNombre.Text = "ALFA DOS"
@@ -108,7 +101,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub GuardarRechazaNombreVacioGrupoInexistenteYNipIncompleto()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Capturar(frm, "5555666677778888")
                    frm.ctxtClaveGrupo.Text = "000"
                    frm.GuardarToolStripButton.PerformClick() : Esperar()
@@ -129,7 +122,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub BorrarEliminaSinMovimientosYSeNiegaConMovimientos()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Certificado("1000000000000001", "ALFA")
                    Certificado("2000000000000002", "BETA")
                    Ejecutar("INSERT INTO CerCdx VALUES ('2000000000000002', '20261201', '000', NULL, NULL, NULL, 100, 0, '1')")
@@ -150,7 +143,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub CrearTomaElSiguienteFolioYArmaLaClaveConLaLicenciaYElDigito()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 41)")
                    frm.CrearToolStripButton.PerformClick() : Esperar()
                    Assert.Equal("3456112200000042", frm.txtClaveVip.Text)
@@ -165,7 +158,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub UnaSumaMultiploDeDiezDaDigitoCero()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 5)")
                    frm.CrearToolStripButton.PerformClick() : Esperar()
                    Assert.Equal("3456112000000006", frm.txtClaveVip.Text)
@@ -190,7 +183,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub UnClicEnElGridVacioNoCargaNada()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    frm.grdCli.Focus()
                    Evento(frm.grdCli, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
                    Assert.Equal("", frm.txtClaveVip.Text)
@@ -221,7 +214,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub ConsultarGruposPoneElGrupoElegido()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Ejecutar("INSERT INTO CerGpo VALUES ('001', 'EMPLEADOS')")
                    Capturar(frm, "1000000000000001")
                    Responder(Sub(f)
@@ -238,7 +231,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub AltaDeGruposAgregaYModificaUnGrupo()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Responder(Sub(f)
                                  Dim g = CType(f, frmCrt_AltaGrupos)
                                  g.ctxtClaveGrupo.Text = "002"
@@ -259,7 +252,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub CambiarLaFechaDeAltaMuestraLosDias()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Capturar(frm, "1000000000000001")
                    frm.dtpFechaAlta.Value = Date.Today.AddDays(-10)
                    Assert.Equal("10", frm.lblDias.Text)

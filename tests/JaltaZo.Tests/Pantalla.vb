@@ -127,6 +127,14 @@ Public Module Pantalla
         Ejecutar("DELETE FROM CerGpo WHERE CerGpo_Cve <> '000'")
     End Sub
 
+    ' btnOrd abierto sobre una base de datos limpia
+    Public Function AbrirCertificados() As JaltaZo.btnOrd
+        Limpiar()
+        Dim frm As New JaltaZo.btnOrd
+        frm.Show() : Esperar()
+        Return frm
+    End Function
+
     Public Sub Certificado(clave As String, nombre As String, Optional grupo As String = "000", Optional email As String = Nothing)
         Ejecutar("INSERT INTO CerCer VALUES (@p0, @p1, '20261201', @p2, @p3, @p4, 0, NULL)", clave, nombre, grupo, email, StrDup(100, "0"))
     End Sub

@@ -6,13 +6,6 @@ Imports JaltaZo
 ' mostrando ellas mismas los controles que la contraseña mostraría
 Public Class VendedorTests
 
-    Private Function Abrir() As btnOrd
-        Limpiar()
-        Dim frm As New btnOrd
-        frm.Show() : Esperar()
-        Return frm
-    End Function
-
     Private Function Controles(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control).SelectMany(Function(h) {h}.Concat(Controles(h)))
     End Function
@@ -20,7 +13,7 @@ Public Class VendedorTests
     <Fact>
     Public Sub UnaContrasenaIncorrectaSeRechazaYNoMuestraNada()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Responder(Sub(f)
                                  Controles(f).OfType(Of TextBox).First().Text = "0000"
                                  f.AcceptButton.PerformClick()
@@ -36,7 +29,7 @@ Public Class VendedorTests
     <Fact>
     Public Sub ImportarRegistraLosCertificadosBuenosYListaLosErrores()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Certificado("9999000011112222", "EXISTENTE")
                    Dim archivo As String = Path.Combine(Path.GetTempPath(), "Giftcards_prueba.csv")
                    File.WriteAllLines(archivo, {
@@ -70,7 +63,7 @@ Public Class VendedorTests
     <Fact>
     Public Sub AltaAutomaticaDeTresDaTresClavesConFoliosYDigitos()
         Correr(Sub()
-                   Dim frm = Abrir()
+                   Dim frm = AbrirCertificados()
                    Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 5)")
                    frm.btnAltAut.Visible = True
                    frm.nudMax.Value = 3
