@@ -240,7 +240,7 @@ Partial Class btnOrd
         'txtImp
         '
         Me.txtImp.Location = New System.Drawing.Point(213, 19)
-        Me.txtImp.MaxLength = 6
+        Me.txtImp.MaxLength = 10
         Me.txtImp.Name = "txtImp"
         Me.txtImp.Size = New System.Drawing.Size(59, 20)
         Me.txtImp.TabIndex = 6

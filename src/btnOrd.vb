@@ -370,7 +370,7 @@ Public Class btnOrd
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
             cnnBDCli.Close()
             cnnBDCli.Dispose()
         End Try
@@ -400,7 +400,7 @@ Public Class btnOrd
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
-            darCli.Close()
+            If darCli IsNot Nothing Then darCli.Close()
         End Try
 
     End Sub
@@ -621,6 +621,7 @@ Public Class btnOrd
 
         'Clave de vip   
 
+        bolOK = False
         If Not Valida_Vip() Then Exit Sub
 
         Select Case Mid(txtClaveVip.Text, 1, 1)
@@ -670,6 +671,7 @@ Public Class btnOrd
         End If
 
         txtClaveVip.Text = strTarj
+        bolOK = True
 
         ActivarInactivar_Campos(True)
 
@@ -704,7 +706,8 @@ Public Class btnOrd
             cmdDatos.ExecuteNonQuery()
 
         Catch ex As Exception
-
+            bolError = True
+            strMsg = ex.Message
         Finally
             cmdDatos.Dispose()
         End Try
@@ -836,7 +839,7 @@ Public Class btnOrd
         Finally
             cmdCdx.Dispose()
             dapCdx.Dispose()
-            darCdx.Close()
+            If darCdx IsNot Nothing Then darCdx.Close()
             cnnBDCdx.Close()
             cnnBDCdx.Dispose()
         End Try
@@ -882,7 +885,6 @@ Public Class btnOrd
         If lblGrupo.Text = "" Then
             If ctxtClaveGrupo.Text = "000" Then
                 lblGrupo.Text = "GRUPO 000"
-                Return True
             Else
                 Beep()
                 ErrorProv.SetError(ctxtClaveGrupo, MsgErr(6))
@@ -978,7 +980,7 @@ Public Class btnOrd
         Finally
             cmdGpo.Dispose()
             dapGpo.Dispose()
-            darGpo.Close()
+            If darGpo IsNot Nothing Then darGpo.Close()
             cnnBDGpo.Close()
             cnnBDGpo.Dispose()
         End Try
@@ -1023,152 +1025,162 @@ Public Class btnOrd
         Catch ex As Exception
         End Try
 
-        FileOpen(3, strPathArchErr, OpenMode.Output)
+        Try
+            FileOpen(3, strPathArchErr, OpenMode.Output)
 
-        FileOpen(2, strTxt, OpenMode.Input)
+            FileOpen(2, strTxt, OpenMode.Input)
 
-        strMsg = "REGISTROS  CON  ERROR"
-        Crear_ArchivoTxt()
+            strMsg = "REGISTROS  CON  ERROR"
+            Crear_ArchivoTxt()
 
-        'devuelve el control de Forms, que tiene el puntero
-        Cursor.Current = Cursors.WaitCursor
+            'devuelve el control de Forms, que tiene el puntero
+            Cursor.Current = Cursors.WaitCursor
 
-        cnnBDCli.ConnectionString = modstrcnnBDCer
-        cnnBDCli.Open()
+            cnnBDCli.ConnectionString = modstrcnnBDCer
+            cnnBDCli.Open()
 
-        Do While Not EOF(2)
-            strLinea = LineInput(2)
+            Do While Not EOF(2)
+                strLinea = LineInput(2)
 
-            Dim aReg() As String
-            aReg = Split(strLinea, ",")
+                Dim aReg() As String
+                aReg = Split(strLinea, ",")
 
-            Try
-                strCon = aReg(0).Trim
-            Catch ex As Exception
-                strCon = ""
-            End Try
+                Try
+                    strCon = aReg(0).Trim
+                Catch ex As Exception
+                    strCon = ""
+                End Try
 
 
-            Try
-                strNumCer = aReg(1).Trim
+                Try
+                    strNumCer = aReg(1).Trim
 
-            Catch ex As Exception
-                strNumCer = ""
-            End Try
+                Catch ex As Exception
+                    strNumCer = ""
+                End Try
 
-            If Len(strNumCer) = 9 Then
-                strNumCer = Mid(strNumCer, 2, 7)
-            End If
+                If Len(strNumCer) = 9 Then
+                    strNumCer = Mid(strNumCer, 2, 7)
+                End If
 
-            Try
-                strNumCer = Replace(strNumCer, ";", "")
-            Catch ex As Exception
-            End Try
-            Try
-                strNumCer = Replace(strNumCer, "?", "")
-            Catch ex As Exception
-            End Try
+                Try
+                    strNumCer = Replace(strNumCer, ";", "")
+                Catch ex As Exception
+                End Try
+                Try
+                    strNumCer = Replace(strNumCer, "?", "")
+                Catch ex As Exception
+                End Try
 
-            If strNumCer = "" Then
-                strMsg = strImp + " Certificado en blanco"
-                Asignar_Mensaje()
-                Continue Do
-            End If
+                If strNumCer = "" Then
+                    strMsg = strImp + " Certificado en blanco"
+                    Asignar_Mensaje()
+                    Continue Do
+                End If
 
-            Try
-                decImp1 = CDec(aReg(2))
-            Catch ex As Exception
-                decImp1 = 0
-            End Try
+                Try
+                    decImp1 = CDec(aReg(2))
+                Catch ex As Exception
+                    decImp1 = 0
+                End Try
 
-            'Rutina para validar longitud del certificado. 
-            '16 digitos normales
-            '20 digitos para arrendadora
-            '99 para comprobar que solo sea numerico
-            Select Case chkImpTod.Checked
-                Case False
-                    If Len(strNumCer) <> 16 Then
-                        strImp = Format(decImp1, "#,##0.00").ToString.Trim()
-                        strImp = StrDup(18 - Len(strImp), " ") + strImp
-                        strMsg = strImp + " No es de 16 dígitos"
+                'Rutina para validar longitud del certificado. 
+                '16 digitos normales
+                '20 digitos para arrendadora
+                '99 para comprobar que solo sea numerico
+                Select Case chkImpTod.Checked
+                    Case False
+                        If Len(strNumCer) <> 16 Then
+                            strImp = Format(decImp1, "#,##0.00").ToString.Trim()
+                            strImp = StrDup(18 - Len(strImp), " ") + strImp
+                            strMsg = strImp + " No es de 16 dígitos"
+                            Asignar_Mensaje()
+                            Continue Do
+                        End If
+                    Case True
+                End Select
+
+                'Rutina para validar que solo sea numérico
+                If Not IsNumeric(strNumCer) Then
+                    strMsg = "Sólo números"
+                    Asignar_Mensaje()
+                    Continue Do
+                End If
+
+                Try
+                    decImp2 = CDec(aReg(3))
+                Catch ex As Exception
+                    decImp2 = 0
+                End Try
+
+                Try
+                    decImp3 = CDec(aReg(4))
+                Catch ex As Exception
+                    decImp3 = 0
+                End Try
+                Try
+                    decImp4 = CDec(aReg(5))
+                Catch ex As Exception
+                    decImp4 = 0
+                End Try
+
+                Try
+                    datFec = CDate(aReg(6))
+                Catch ex As Exception
+                    datFec = Now.Date
+                End Try
+
+                strFechaG = Format(datFec, "yyyyMMdd HH:mm:ss").ToString
+
+                bolError = False
+                Leer_Cliente2()
+                'Si ya existe el vip, solo actualiza cardex
+                If bolExisteVip Then
+
+                    strMsg = "Ya existe"
+                    Asignar_Mensaje()
+                    Registrar_Cardex()
+
+                Else
+
+                    'Alta de Cliente Vip
+                    strCli = "INSERT INTO CerCer VALUES (" +
+                                PreparaStr(strNumCer) + "," +
+                                PreparaStr("") + "," +
+                                PreparaStr(strFechaG) + "," +
+                                PreparaStr("") + "," +
+                                PreparaStr("") + "," +
+                                PreparaStr(StrDup(100, "0")) + "," +
+                                PreparaStr(0) + "," +
+                                PreparaStr("") + ")"
+
+                    dapCli.InsertCommand = New SqlCommand(strCli, cnnBDCli)
+
+                    strDatos = strCli
+                    Actualiza_datos2()
+                    If bolError Then
                         Asignar_Mensaje()
                         Continue Do
                     End If
-                Case True
-            End Select
 
-            'Rutina para validar que solo sea numérico
-            If Not IsNumeric(strNumCer) Then
-                strMsg = "Sólo números"
-                Asignar_Mensaje()
-                Continue Do
-            End If
+                    Registrar_Cardex()
 
-            Try
-                decImp2 = CDec(aReg(3))
-            Catch ex As Exception
-                decImp2 = 0
-            End Try
+                End If
 
-            Try
-                decImp3 = CDec(aReg(4))
-            Catch ex As Exception
-                decImp3 = 0
-            End Try
-            Try
-                decImp4 = CDec(aReg(5))
-            Catch ex As Exception
-                decImp4 = 0
-            End Try
+            Loop
 
-            Try
-                datFec = CDate(aReg(6))
-            Catch ex As Exception
-                datFec = Now.Date
-            End Try
+        Catch ex As Exception
+            MessageBox.Show(ex.Message.ToString)
+        Finally
+            cnnBDCli.Close()
+            cnnBDCli.Dispose()
 
-            strFechaG = Format(datFec, "yyyyMMdd HH:mm:ss").ToString
+            'restablece el puntero de Forms
+            Cursor.Current = Cursors.Default
 
-            Leer_Cliente2()
-            'Si ya existe el vip, solo actualiza cardex
-            If bolExisteVip Then
-
-                strMsg = "Ya existe"
-                Asignar_Mensaje()
-                Registrar_Cardex()
-
-            Else
-
-                'Alta de Cliente Vip
-                strCli = "INSERT INTO CerCer VALUES (" +
-                            PreparaStr(strNumCer) + "," +
-                            PreparaStr("") + "," +
-                            PreparaStr(strFechaG) + "," +
-                            PreparaStr("") + "," +
-                            PreparaStr("") + "," +
-                            PreparaStr(StrDup(100, "0")) + "," +
-                            PreparaStr(0) + "," +
-                            PreparaStr("") + ")"
-
-                dapCli.InsertCommand = New SqlCommand(strCli, cnnBDCli)
-
-                strDatos = strCli
-                Actualiza_datos2()
-
-                Registrar_Cardex()
-
-            End If
-
-        Loop
-
-        cnnBDCli.Close()
-        cnnBDCli.Dispose()
-
-        'restablece el puntero de Forms
-        Cursor.Current = Cursors.Default
-
-        FileClose(2)
-        FileClose(3)
+            FileClose(2)
+            FileClose(3)
+        End Try
 
         If intAlt > 0 Then
             strMsg = "Alta de " + intAlt.ToString + " de " + intKont.ToString + " certificados"
@@ -1201,6 +1213,10 @@ Public Class btnOrd
 
             strDatos = strCdx
             Actualiza_datos2()
+            If bolError Then
+                intAlt = intAlt - 1
+                Asignar_Mensaje()
+            End If
 
             dapCdx.Dispose()
         End If
@@ -1262,13 +1278,15 @@ Public Class btnOrd
 
     Private Sub Asignar_Mensaje()
 
-        If Len(strNumCer) > 16 Then
-            strNumCer = Mid(strNumCer, 1, 16)
+        ' A copy, so that the certificate number itself stays whole for the cardex
+        Dim strCer As String = strNumCer
+        If Len(strCer) > 16 Then
+            strCer = Mid(strCer, 1, 16)
         End If
 
-        strNumCer = strNumCer + StrDup(16 - Len(strNumCer), " ")
+        strCer = strCer + StrDup(16 - Len(strCer), " ")
 
-        strMsg = strNumCer + "  " + strMsg
+        strMsg = strCer + "  " + strMsg
 
         Crear_ArchivoTxt()
 
@@ -1379,10 +1397,11 @@ Public Class btnOrd
                     Try
                         smtserver.Send(mailMessage)
                         bolInter = True
-                        mailMessage.Attachments.Dispose()
 
                     Catch ex As Exception
-
+                        MessageBox.Show("Error al enviar correo: " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Finally
+                        mailMessage.Attachments.Dispose()
                     End Try
                 End If
             Catch ex As Exception
@@ -1458,7 +1477,8 @@ Public Class btnOrd
             cmdFol = New SqlClient.SqlCommand(strFol, cnnBDFol)
             intFolio = cmdFol.ExecuteScalar
         Catch ex As Exception
-
+            intFolio = 0
+            MessageBox.Show("Error al obtener folio: " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             cmdFol.Dispose()
             cnnBDFol.Close()
@@ -1474,7 +1494,9 @@ Public Class btnOrd
             cmdFol = New SqlClient.SqlCommand(strFol, cnnBDFol)
             intFolio = cmdFol.ExecuteScalar
         Catch ex As Exception
-
+            intFolio = 0
+            bolError = True
+            strMsg = ex.Message
         Finally
             cmdFol.Dispose()
         End Try
@@ -1494,8 +1516,12 @@ Public Class btnOrd
         If Respuesta = MsgBoxResult.Yes Then
             Alta_Certificados()
             Beep()
-            MessageBox.Show("Alta de Certificado " + strCven, "Alta registrada...", _
-                             MessageBoxButtons.OK, MessageBoxIcon.Information)
+            If bolError Then
+                MessageBox.Show("Error al dar de alta certificados: " + strMsg, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Else
+                MessageBox.Show("Alta de Certificado " + strCven, "Alta registrada...", _
+                                 MessageBoxButtons.OK, MessageBoxIcon.Information)
+            End If
 
         End If
 
@@ -1542,9 +1568,11 @@ Public Class btnOrd
 
         End If
 
+        bolError = False
         For intJ = 1 To nudMax.Value
 
             Calcular_DigVer()
+            If bolError Then Exit For
 
             strCli = "INSERT INTO CerCer VALUES (" +
                       PreparaStr(strCven) + "," +
@@ -1561,6 +1589,7 @@ Public Class btnOrd
             strDatos = strCli
 
             Actualiza_datos2()
+            If bolError Then Exit For
 
         Next
 
@@ -1573,7 +1602,7 @@ Public Class btnOrd
         cnnBDCli.Dispose()
 
         strTipo = "P"
-        strActividad = "Alta automática: " + nudMax.Value.ToString + " certificados."
+        strActividad = "Alta automática: " + (intJ - 1).ToString + " certificados."
         Registra_seguridad()
         Beep()
 
@@ -1688,7 +1717,7 @@ Public Class btnOrd
                     If Len(strMsg) > 200 Then strMsg = Mid(strMsg, 1, 200)
 
                     strActividad = strMsg
-                    Registra_seguridad()
+                    If bolInter Then Registra_seguridad()
                     Beep()
 
                     Proceso_cancelar()
@@ -1709,6 +1738,7 @@ Public Class btnOrd
         Cursor.Current = Cursors.WaitCursor
 
         Calcular_DigVer()
+        If intFolio = 0 Then Exit Sub
 
         txtClaveVip.Text = strCven
 

@@ -61,6 +61,28 @@ Public Class CertificadosTests
     End Sub
 
     <Fact>
+    Public Sub SinBaseDeDatosLaClaveAvisaYNoCierraLaVentana()
+        Correr(Sub()
+                   Dim frm = AbrirCertificados()
+                   SinBaseDeDatos()
+                   Capturar(frm, "1000000000000001")
+                   Assert.NotEmpty(Mensajes)
+                   Assert.True(frm.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ElImporteAceptaMilesYCentavos()
+        Correr(Sub()
+                   Dim frm = AbrirCertificados()
+                   Capturar(frm, "5555666677778888")
+                   frm.txtImp.Text = ""
+                   Teclear(frm.txtImp, "1500.75")
+                   Assert.Equal("1500.75", frm.txtImp.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GuardarDaDeAltaUnCertificadoNuevoYLoRegistraEnLaBitacora()
         Correr(Sub()
                    Dim frm = AbrirCertificados()

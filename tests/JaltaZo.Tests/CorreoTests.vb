@@ -29,9 +29,9 @@ Public Class CorreoTests
         Smtp.Kill() : Smtp.WaitForExit()
     End Sub
 
-    Private Function Enviar(email As String) As btnOrd
+    Private Function Enviar(email As String, Optional puerto As String = "2526") As btnOrd
         Limpiar()
-        Ejecutar("UPDATE CerPrm SET CerPrm_PtoSmtp = '2526'")
+        Ejecutar("UPDATE CerPrm SET CerPrm_PtoSmtp = @p0", puerto)
         Leer_Configuracion()
         Certificado("1000000000000001", "ALFA", email:=email)
         Dim frm As New btnOrd
@@ -74,6 +74,15 @@ Public Class CorreoTests
                    Assert.Equal("Alta: Correo enviado a 1000000000000001, ALFA, alfa@localhost", Valor("SELECT CerSeg_Act FROM CerSeg"))
                    Assert.False(Application.OpenForms.OfType(Of frmCrt_Enviando).Single().Visible)
                    Assert.Equal("", frm.txtClaveVip.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnServidorDeCorreoInalcanzableSeAvisaYNoSeRegistraComoEnviado()
+        Correr(Sub()
+                   Enviar("alfa@localhost", "2527")
+                   Assert.StartsWith("Error al enviar correo: ", Mensajes.Single())
+                   Assert.Equal(0, Valor("SELECT COUNT(*) FROM CerSeg"))
                End Sub)
     End Sub
 

@@ -127,6 +127,20 @@ Public Module Pantalla
         Ejecutar("DELETE FROM CerGpo WHERE CerGpo_Cve <> '000'")
     End Sub
 
+    ' Desde aquí la aplicación no alcanza el servidor de base de datos (nada escucha en el puerto 1)
+    Public Sub SinBaseDeDatos()
+        modstrcnnBDCer = modstrcnnBDCer.Replace(",14331;", ",1;Connect Timeout=2;")
+    End Sub
+
+    ' Lo que el usuario teclea en el control, tecla por tecla (WM_CHAR)
+    Public Sub Teclear(control As Control, texto As String)
+        Dim wndProc As MethodInfo = control.GetType().GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each c As Char In texto
+            wndProc.Invoke(control, {Message.Create(control.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+        Esperar()
+    End Sub
+
     ' btnOrd abierto sobre una base de datos limpia
     Public Function AbrirCertificados() As JaltaZo.btnOrd
         Limpiar()

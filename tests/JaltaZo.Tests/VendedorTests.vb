@@ -61,6 +61,49 @@ Public Class VendedorTests
     End Sub
 
     <Fact>
+    Public Sub ImportarConTodasLasLongitudesGuardaLaClaveEnteraYNoCuentaLoQueFalla()
+        Correr(Sub()
+                   Dim frm = AbrirCertificados()
+                   Certificado("12345678901234567890", "ARRENDADORA")
+                   Dim archivo As String = Path.Combine(Path.GetTempPath(), "Giftcards_largos.csv")
+                   File.WriteAllLines(archivo, {
+                       "1,12345678901234567890,75,,,,2026-12-02",
+                       "2,123456789012345678901,10,,,,2026-12-02",
+                       "3,1234567,5,,,,2026-12-02"})
+                   frm.chkImpTod.Checked = True
+                   frm.ImportarToolStripButton1.Visible = True
+                   Responder(Sub(f)
+                                 Controles(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = archivo
+                                 f.AcceptButton.PerformClick()
+                             End Sub)
+                   Contestar(DialogResult.Yes)
+                   frm.ImportarToolStripButton1.PerformClick() : Esperar()
+                   Assert.Equal("Se detectaron 2 certificados con error. ", Mensajes(1).TrimEnd(ControlChars.Cr))
+                   Assert.Equal("12345678901234567890,75.00|1234567,5.00",
+                                String.Join("|", Renglones("SELECT CerCdx_Cve, CerCdx_Car FROM CerCdx ORDER BY CerCdx_Con").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "," & r(1))))
+                   Assert.Equal(2, Valor("SELECT COUNT(*) FROM CerCer"))
+                   Assert.Equal("Importación certificados:  Alta de 2 de 3 certificados", Valor("SELECT CerSeg_Act FROM CerSeg WHERE CerSeg_Tip = 'A'"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AltaAutomaticaSeDetieneEnUnaClaveQueYaExisteYLoDice()
+        Correr(Sub()
+                   Dim frm = AbrirCertificados()
+                   Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 5)")
+                   Certificado("3456112900000007", "YA EXISTE")
+                   frm.btnAltAut.Visible = True
+                   frm.nudMax.Value = 3
+                   Contestar(DialogResult.Yes) : Contestar(DialogResult.OK)
+                   frm.btnAltAut.PerformClick() : Esperar()
+                   Assert.StartsWith("Error al dar de alta certificados: ", Mensajes(1))
+                   Assert.Equal({"3456112000000006", "3456112900000007"},
+                                Renglones("SELECT CerCer_Cve FROM CerCer ORDER BY 1").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
+                   Assert.Equal("Alta automática: 1 certificados.", Valor("SELECT CerSeg_Act FROM CerSeg WHERE CerSeg_Tip = 'P'"))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AltaAutomaticaDeTresDaTresClavesConFoliosYDigitos()
         Correr(Sub()
                    Dim frm = AbrirCertificados()
