@@ -388,7 +388,7 @@ Partial Class frmCrt_AltaMovimientos
         '
         Me.txtCompra.ContextMenu = Me.cmnCli
         Me.txtCompra.Location = New System.Drawing.Point(650, 25)
-        Me.txtCompra.MaxLength = 6
+        Me.txtCompra.MaxLength = 10
         Me.txtCompra.Name = "txtCompra"
         Me.txtCompra.Size = New System.Drawing.Size(59, 20)
         Me.txtCompra.TabIndex = 6
@@ -400,7 +400,7 @@ Partial Class frmCrt_AltaMovimientos
         '
         Me.TxtConsumo.ContextMenu = Me.cmnCli
         Me.TxtConsumo.Location = New System.Drawing.Point(709, 25)
-        Me.TxtConsumo.MaxLength = 6
+        Me.TxtConsumo.MaxLength = 10
         Me.TxtConsumo.Name = "TxtConsumo"
         Me.TxtConsumo.Size = New System.Drawing.Size(59, 20)
         Me.TxtConsumo.TabIndex = 7

@@ -171,9 +171,10 @@ Public Class frmCrt_AltaMovimientos
 
         Try
             grdCdx.UnSelect(0)
-            ' Selects grid row intCon - 1. Any failure is ignored and the grid keeps the last-row
-            ' selection set by Exhibe_grid.
-            grdCdx.Select(intCon - 1)
+            ' Selects the grid row of movement intCon. Any failure is ignored.
+            For intJ = 0 To davCdx.Count - 1
+                If CInt(davCdx.Item(intJ).Item("aCon")) = intCon Then grdCdx.Select(intJ)
+            Next
         Catch ex As Exception
         End Try
 
@@ -189,7 +190,9 @@ Public Class frmCrt_AltaMovimientos
 
         Try
             grdCdx.UnSelect(0)
-            grdCdx.Select(intCon - 1)
+            For intJ = 0 To davCdx.Count - 1
+                If CInt(davCdx.Item(intJ).Item("aCon")) = intCon Then grdCdx.Select(intJ)
+            Next
         Catch ex As Exception
         End Try
 
@@ -647,8 +650,7 @@ Public Class frmCrt_AltaMovimientos
             strNom = ""
         End Try
 
-        ' strSta here holds the movement status, so for a save it is always "1".
-        modMensaje = modMensaje + "Certificado: " & strSta & " " & strNom
+        modMensaje = modMensaje + "Certificado: " & strCve & " " & strNom
         modMensaje = modMensaje & "  Fec:" & dtpFec.Value.ToShortDateString
         If txtSuc.Text <> "" Then
             modMensaje = modMensaje & "  Suc:" & txtSuc.Text
@@ -782,10 +784,13 @@ Public Class frmCrt_AltaMovimientos
             lblPuntos.Text = Format(decTotAbo, "#,##0.00").ToString
             lblSaldo.Text = Format(decSal, "#,##0.00").ToString
 
-            ' Copies the view into a new table, so the current sort order is lost. The cursor is
-            ' then moved back to the last row.
+            ' Copies the view into a new table, so the current sort order is lost, and shows the
+            ' copy, so the grid and a double-click read the same rows. The cursor is then moved
+            ' back to the last row.
             datTabla = davCdx.ToTable
             davCdx = New DataView(datTabla)
+            davCdx.AllowNew = False
+            grdCdx.DataSource = davCdx
 
             'reposicionar al final.
             'Nota: ya lo habíamos hecho antes, pero si ordenamos...
@@ -982,8 +987,8 @@ Public Class frmCrt_AltaMovimientos
 
     End Sub
     ''' <summary>
-    ''' Runs strDatos on cmdDatos, so the parameters must already be on cmdDatos. An error is shown
-    ''' here and not raised, so the caller still writes the audit entry.
+    ''' Runs strDatos on cmdDatos, so the parameters must already be on cmdDatos. An error is raised
+    ''' to the caller, which shows it and writes no audit entry.
     ''' </summary>
     Private Sub Actualiza_datos()
 
@@ -994,7 +999,7 @@ Public Class frmCrt_AltaMovimientos
             cmdDatos.Connection = cnnBDVip
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            Throw
         Finally
             cmdDatos.Dispose()
             cnnBDVip.Close()
@@ -1007,6 +1012,7 @@ Public Class frmCrt_AltaMovimientos
     Private Sub Proceso_claveCliente()
 
         ' An empty key flags the field, disables editing and stops here.
+        bolOk = False
         If Valida_Vip() = False Then
             Exit Sub
         End If
@@ -1075,6 +1081,7 @@ Public Class frmCrt_AltaMovimientos
         End If
 
         txtCve.Text = strTarj
+        bolOk = True
         ActivarInactivar_Campos(True)
         Leer_Cliente()
 

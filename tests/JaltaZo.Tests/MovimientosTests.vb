@@ -94,6 +94,28 @@ Public Class MovimientosTests
     End Sub
 
     <Fact>
+    Public Sub CompraYConsumoAceptanMilesYCentavos()
+        Correr(Sub()
+                   Dim frm = Abrir()
+                   frm.txtCompra.Text = "" : frm.TxtConsumo.Text = ""
+                   Teclear(frm.txtCompra, "1500.75")
+                   Teclear(frm.TxtConsumo, "1200.50")
+                   Assert.Equal("1500.75 1200.50", frm.txtCompra.Text & " " & frm.TxtConsumo.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DobleClicEnElGridOrdenadoEditaElRenglonQueSeVe()
+        Correr(Sub()
+                   Dim frm = Abrir()
+                   CType(frm.grdCdx.DataSource, DataView).Sort = "aSuc DESC"
+                   EditarRenglon(frm, 0)
+                   Assert.Equal("002", frm.txtSuc.Text)
+                   Assert.Equal("120.50", frm.TxtConsumo.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GuardarRechazaCompraYConsumoJuntosOAmbosEnCero()
         Correr(Sub()
                    Dim frm = Abrir()
