@@ -52,34 +52,38 @@ Public Class frmCrt_ManPrm
 
 
     Private Sub Proceso_Grabar()
-        ' The first character of the CerPrm_Vec string holds the automatic purchase option: 0 is
-        ' "Cargar importe", 1 is "Cargar diferencia". Only that character is replaced, so the rest
-        ' of the vector is kept.
-        Mid(strVec, 1, 1) = cmbDefOpc.SelectedIndex.ToString
+        Try
+            ' The first character of the CerPrm_Vec string holds the automatic purchase option: 0 is
+            ' "Cargar importe", 1 is "Cargar diferencia". Only that character is replaced, so the rest
+            ' of the vector is kept. With no vector read (no row, or the read failed) this fails.
+            Mid(strVec, 1, 1) = cmbDefOpc.SelectedIndex.ToString
 
-        cnnBDCli.ConnectionString = modstrcnnBDCer
-        cnnBDCli.Open()
+            cnnBDCli.ConnectionString = modstrcnnBDCer
+            cnnBDCli.Open()
 
-        strCdx = "UPDATE CerPrm SET " & _
-            "CerPrm_Vec = " & PreparaStr(strVec) & _
-            " WHERE CerPrm_Cve = " & PreparaStr("0001")
+            strCdx = "UPDATE CerPrm SET " & _
+                "CerPrm_Vec = " & PreparaStr(strVec) & _
+                " WHERE CerPrm_Cve = " & PreparaStr("0001")
 
-        dapCdx.UpdateCommand = New SqlCommand(strCdx, cnnBDCli)
+            dapCdx.UpdateCommand = New SqlCommand(strCdx, cnnBDCli)
 
-        strDatos = strCdx
-        Call Actualiza_datos2()
+            strDatos = strCdx
+            Call Actualiza_datos2()
 
-        dapCdx.Dispose()
-        cnnBDCli.Close()
-        cnnBDCli.Dispose()
+            ' Actualiza_datos2 raises its errors, so the audit entry is written only for an update
+            ' that was made.
+            strTipo = "M"
+            strActividad = "Modificación opción: " & cmbDefOpc.Text
+            Call Registra_seguridad()
 
-        ' Actualiza_datos2 shows its own errors and does not stop this method, so the audit entry
-        ' is written even when the update failed.
-        strTipo = "M"
-        strActividad = "Modificación opción: " & strSta
-        Call Registra_seguridad()
-
-        Beep()
+            Beep()
+        Catch ex As Exception
+            MessageBox.Show("Error al actualizar datos: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            dapCdx.Dispose()
+            cnnBDCli.Close()
+            cnnBDCli.Dispose()
+        End Try
     End Sub
 
     Private Sub Leer_Prm()
@@ -129,7 +133,7 @@ Public Class frmCrt_ManPrm
             cmdDatos = New SqlCommand(strDatos, cnnBDCli)
             cmdDatos.ExecuteNonQuery()
         Catch ExcepcionSql As Exception
-            MessageBox.Show("Error al actualizar datos:" & Err.Number & " " & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         Finally
             cmdDatos.Dispose()
         End Try

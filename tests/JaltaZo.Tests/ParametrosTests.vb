@@ -40,6 +40,24 @@ Public Class ParametrosTests
     End Sub
 
     <Fact>
+    Public Sub GuardarSinBaseDeDatosAvisaSinCerrarseNiRegistrar()
+        Correr(Sub()
+                   Limpiar()
+                   Dim frm As New frmCrt_ManPrm
+                   frm.Show() : Esperar()
+                   SinBaseDeDatos()
+                   frm.GuardarToolStripButton.PerformClick() : Esperar()
+                   Dim sinVector As New frmCrt_ManPrm
+                   sinVector.Show() : Esperar()
+                   sinVector.GuardarToolStripButton.PerformClick() : Esperar()
+                   Assert.Equal(3, Mensajes.Count)
+                   Assert.StartsWith("Error al actualizar datos: ", Mensajes(0))
+                   Assert.StartsWith("Error al actualizar datos: ", Mensajes(2))
+                   Assert.Equal(0, Valor("SELECT COUNT(*) FROM CerSeg"))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CompraConOpcionCeroCargaElImporte()
         Correr(Sub()
                    Certificados()
