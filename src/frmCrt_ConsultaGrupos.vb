@@ -166,7 +166,8 @@ Public Class frmCrt_ConsultaGrupos
             Registra_seguridad()
 
         Catch Excep As Exception
-
+            Cursor.Current = Cursors.Default
+            MessageBox.Show(Excep.Message.ToString)
         End Try
 
     End Sub

@@ -43,10 +43,8 @@ Public Class frmCrt_Gpo
             cmdDatos.Parameters.AddWithValue("@Cve", "0001")
             cmdDatos.ExecuteNonQuery()
         Catch ex As Exception
-            ' The error is only shown, so the caller still closes the connection and writes the
-            ' audit entry.
-            MessageBox.Show("Error al actualizar datos:" & Err().Number & " " & Err().Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Exit Sub
+            ' The caller shows the error and writes no audit entry.
+            Throw
         Finally
             cmdDatos.Dispose()
         End Try
@@ -106,37 +104,41 @@ Public Class frmCrt_Gpo
     End Sub
 
     Private Sub GuardarToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GuardarToolStripButton.Click
-
-        cnnBDCli.ConnectionString = modstrcnnBDCer
-        cnnBDCli.Open()
-
-
         Try
-            strGpoX = ctxtClaveGrupo.Text
+            cnnBDCli.ConnectionString = modstrcnnBDCer
+            cnnBDCli.Open()
+
+
+            Try
+                strGpoX = ctxtClaveGrupo.Text
+            Catch ex As Exception
+                strGpoX = ""
+            End Try
+
+            strCli = "UPDATE CerPrm SET CerPrm_Gpo = @Gpo" & _
+                                                   " WHERE CerPrm_Cve = @Cve"
+            'Prepara commando para actualizar datos 
+            dapCli.UpdateCommand = New SqlClient.SqlCommand(strCli, cnnBDCli)
+
+            'Actualiza datos 
+            strDatos = strCli
+            ' This needs strDatos and strGpoX set and cnnBDCli open beforehand.
+            Actualiza_datos2()
+
+            strTipo = "M"
+            strActividad = "Modificación: Gpo: " & strGpoX & " " & lblGrupo.Text
+            ' This writes the audit entry from strTipo and strActividad, so both must be set before
+            ' the call.
+            Registra_seguridad()
+            Beep()
         Catch ex As Exception
-            strGpoX = ""
+            MessageBox.Show("Error al actualizar datos: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Finally
+            'Libera objetos 
+            dapCli.Dispose()
+            cnnBDCli.Close()
+            cnnBDCli.Dispose()
         End Try
-
-        strCli = "UPDATE CerPrm SET CerPrm_Gpo = @Gpo" & _
-                                               " WHERE CerPrm_Cve = @Cve"
-        'Prepara commando para actualizar datos 
-        dapCli.UpdateCommand = New SqlClient.SqlCommand(strCli, cnnBDCli)
-
-        'Actualiza datos 
-        strDatos = strCli
-        ' This needs strDatos and strGpoX set and cnnBDCli open beforehand.
-        Actualiza_datos2()
-
-        'Libera objetos 
-        dapCli.Dispose()
-        cnnBDCli.Close()
-        cnnBDCli.Dispose()
-        strTipo = "M"
-        strActividad = "Modificación: Gpo: " & strGpoX & " " & lblGrupo.ToString
-        ' This writes the audit entry from strTipo and strActividad, so both must be set before
-        ' the call.
-        Registra_seguridad()
-        Beep()
     End Sub
 
 End Class
