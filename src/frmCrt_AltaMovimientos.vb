@@ -998,8 +998,6 @@ Public Class frmCrt_AltaMovimientos
             cmdDatos.CommandText = strDatos
             cmdDatos.Connection = cnnBDVip
             cmdDatos.ExecuteNonQuery()
-        Catch ex As Exception
-            Throw
         Finally
             cmdDatos.Dispose()
             cnnBDVip.Close()

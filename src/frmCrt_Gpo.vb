@@ -42,9 +42,7 @@ Public Class frmCrt_Gpo
             ' This key must match the record read in Leer_Prm.
             cmdDatos.Parameters.AddWithValue("@Cve", "0001")
             cmdDatos.ExecuteNonQuery()
-        Catch ex As Exception
-            ' The caller shows the error and writes no audit entry.
-            Throw
+            ' An error is left to the caller, which shows it and writes no audit entry.
         Finally
             cmdDatos.Dispose()
         End Try

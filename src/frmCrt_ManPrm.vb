@@ -132,8 +132,7 @@ Public Class frmCrt_ManPrm
             ' This runs on cnnBDCli, so the caller must open it first.
             cmdDatos = New SqlCommand(strDatos, cnnBDCli)
             cmdDatos.ExecuteNonQuery()
-        Catch ExcepcionSql As Exception
-            Throw
+            ' An error is left to the caller, which shows it and writes no audit entry.
         Finally
             cmdDatos.Dispose()
         End Try
