@@ -10,6 +10,28 @@ Public Class VendedorTests
         Return c.Controls.Cast(Of Control).SelectMany(Function(h) {h}.Concat(Controles(h)))
     End Function
 
+    ' El usuario elige con Importar un archivo con estas líneas y confirma el registro
+    Private Sub Importar(frm As btnOrd, nombre As String, ParamArray lineas As String())
+        Dim archivo As String = Path.Combine(Path.GetTempPath(), nombre)
+        File.WriteAllLines(archivo, lineas)
+        frm.ImportarToolStripButton1.Visible = True
+        Responder(Sub(f)
+                      Controles(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = archivo
+                      f.AcceptButton.PerformClick()
+                  End Sub)
+        Contestar(DialogResult.Yes)
+        frm.ImportarToolStripButton1.PerformClick() : Esperar()
+    End Sub
+
+    ' El usuario pide el alta automática de tres certificados; los folios siguen al 5
+    Private Sub AltaDeTres(frm As btnOrd)
+        Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 5)")
+        frm.btnAltAut.Visible = True
+        frm.nudMax.Value = 3
+        Contestar(DialogResult.Yes) : Contestar(DialogResult.OK)
+        frm.btnAltAut.PerformClick() : Esperar()
+    End Sub
+
     <Fact>
     Public Sub UnaContrasenaIncorrectaSeRechazaYNoMuestraNada()
         Correr(Sub()
@@ -31,21 +53,13 @@ Public Class VendedorTests
         Correr(Sub()
                    Dim frm = AbrirCertificados()
                    Certificado("9999000011112222", "EXISTENTE")
-                   Dim archivo As String = Path.Combine(Path.GetTempPath(), "Giftcards_prueba.csv")
-                   File.WriteAllLines(archivo, {
-                       "1,1111222233334444,100.50,,,,2026-12-01",
-                       "2,,50,,,,2026-12-01",
-                       "3,12345,20,,,,2026-12-01",
-                       "4,12345678901234AB,20,,,,2026-12-01",
-                       "5,9999000011112222,30,,,,2026-12-03",
-                       "6,;5555666677778888?,0,,,,2026-12-02"})
-                   frm.ImportarToolStripButton1.Visible = True
-                   Responder(Sub(f)
-                                 Controles(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = archivo
-                                 f.AcceptButton.PerformClick()
-                             End Sub)
-                   Contestar(DialogResult.Yes)
-                   frm.ImportarToolStripButton1.PerformClick() : Esperar()
+                   Importar(frm, "Giftcards_prueba.csv",
+                            "1,1111222233334444,100.50,,,,2026-12-01",
+                            "2,,50,,,,2026-12-01",
+                            "3,12345,20,,,,2026-12-01",
+                            "4,12345678901234AB,20,,,,2026-12-01",
+                            "5,9999000011112222,30,,,,2026-12-03",
+                            "6,;5555666677778888?,0,,,,2026-12-02")
                    Assert.Contains("Total: 6 Certificados", Mensajes(0))
                    Assert.Equal("Se detectaron 4 certificados con error. ", Mensajes(1).TrimEnd(ControlChars.Cr))
                    Assert.Equal(3, Mensajes.Count)
@@ -65,19 +79,11 @@ Public Class VendedorTests
         Correr(Sub()
                    Dim frm = AbrirCertificados()
                    Certificado("12345678901234567890", "ARRENDADORA")
-                   Dim archivo As String = Path.Combine(Path.GetTempPath(), "Giftcards_largos.csv")
-                   File.WriteAllLines(archivo, {
-                       "1,12345678901234567890,75,,,,2026-12-02",
-                       "2,123456789012345678901,10,,,,2026-12-02",
-                       "3,1234567,5,,,,2026-12-02"})
                    frm.chkImpTod.Checked = True
-                   frm.ImportarToolStripButton1.Visible = True
-                   Responder(Sub(f)
-                                 Controles(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = archivo
-                                 f.AcceptButton.PerformClick()
-                             End Sub)
-                   Contestar(DialogResult.Yes)
-                   frm.ImportarToolStripButton1.PerformClick() : Esperar()
+                   Importar(frm, "Giftcards_largos.csv",
+                            "1,12345678901234567890,75,,,,2026-12-02",
+                            "2,123456789012345678901,10,,,,2026-12-02",
+                            "3,1234567,5,,,,2026-12-02")
                    Assert.Equal("Se detectaron 2 certificados con error. ", Mensajes(1).TrimEnd(ControlChars.Cr))
                    Assert.Equal("12345678901234567890,75.00|1234567,5.00",
                                 String.Join("|", Renglones("SELECT CerCdx_Cve, CerCdx_Car FROM CerCdx ORDER BY CerCdx_Con").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "," & r(1))))
@@ -90,12 +96,8 @@ Public Class VendedorTests
     Public Sub AltaAutomaticaSeDetieneEnUnaClaveQueYaExisteYLoDice()
         Correr(Sub()
                    Dim frm = AbrirCertificados()
-                   Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 5)")
                    Certificado("3456112900000007", "YA EXISTE")
-                   frm.btnAltAut.Visible = True
-                   frm.nudMax.Value = 3
-                   Contestar(DialogResult.Yes) : Contestar(DialogResult.OK)
-                   frm.btnAltAut.PerformClick() : Esperar()
+                   AltaDeTres(frm)
                    Assert.StartsWith("Error al dar de alta certificados: ", Mensajes(1))
                    Assert.Equal({"3456112000000006", "3456112900000007"},
                                 Renglones("SELECT CerCer_Cve FROM CerCer ORDER BY 1").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
@@ -107,11 +109,7 @@ Public Class VendedorTests
     Public Sub AltaAutomaticaDeTresDaTresClavesConFoliosYDigitos()
         Correr(Sub()
                    Dim frm = AbrirCertificados()
-                   Valor("SELECT setval(pg_get_serial_sequence('cerfol', 'cerfol_fol'), 5)")
-                   frm.btnAltAut.Visible = True
-                   frm.nudMax.Value = 3
-                   Contestar(DialogResult.Yes) : Contestar(DialogResult.OK)
-                   frm.btnAltAut.PerformClick() : Esperar()
+                   AltaDeTres(frm)
                    Assert.Equal("Alta de Certificado 3456112800000008", Mensajes(1))
                    Assert.Equal({"3456112000000006", "3456112800000008", "3456112900000007"},
                                 Renglones("SELECT CerCer_Cve FROM CerCer ORDER BY 1").Rows.Cast(Of DataRow).Select(Function(r) r(0)))
