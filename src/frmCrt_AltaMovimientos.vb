@@ -125,31 +125,31 @@ Public Class frmCrt_AltaMovimientos
         Inicializar_filtros()
 
         'Cargar tamanio de pantalla
-        Dim inta As New claseResizeForm
-        inta.ResizeForm(Me, mWidht, mHeight)
+        Dim claseFormulario As New claseResizeForm
+        claseFormulario.ResizeForm(Me, mWidht, mHeight)
 
         ' mGrd must be set before ResizeGrid, which takes no grid argument.
         mGrd = Me.grdCdx
-        inta.ResizeGrid()
+        claseFormulario.ResizeGrid()
 
 
         Me.CenterToScreen()
 
         '03-07-2017 leer logo y asignar.
 
-        Dim aLogo As New claseLogoSierra
+        Dim claLogoSierra As New claseLogoSierra
 
-        aLogo.clase_ExhibeLogo()
+        claLogoSierra.clase_ExhibeLogo()
 
         'logo
         Try
-            PicLogo.Image = aLogo.clase_picLogo1c
+            PicLogo.Image = claLogoSierra.clase_picLogo1c
         Catch ex As Exception
         End Try
 
         'icono
         Try
-            Me.Icon = aLogo.clase_icon
+            Me.Icon = claLogoSierra.clase_icon
         Catch ex As Exception
         End Try
 
@@ -224,9 +224,9 @@ Public Class frmCrt_AltaMovimientos
 
         'leer.
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
-        Dim Aconsulta As New frmCrt_ConsultaCertificados
-        Aconsulta.ShowDialog()
-        Aconsulta.Dispose()
+        Dim frmConCliente As New frmCrt_ConsultaCertificados
+        frmConCliente.ShowDialog()
+        frmConCliente.Dispose()
 
         'limpiar
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default

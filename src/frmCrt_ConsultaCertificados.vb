@@ -15,18 +15,18 @@ Public Class frmCrt_ConsultaCertificados
         Exhibe_grid()
         ToolTip1.SetToolTip(Me.grdCer, "Doble click en registro para insertar" & Chr(13) & "Click en columna para ordenar")
 
-        Dim frmated As New claseResizeForm
-        frmated.ResizeForm(Me, mWidht, mHeight)
+        Dim claseFormulario As New claseResizeForm
+        claseFormulario.ResizeForm(Me, mWidht, mHeight)
         mGrd = grdCer
-        frmated.ResizeGrid()
+        claseFormulario.ResizeGrid()
 
         CenterToScreen()
 
-        Dim obtenFoto As New claseLogoSierra
-        obtenFoto.clase_ExhibeLogo()
-        PicLogo.Image = obtenFoto.clase_picLogo1c
+        Dim claLogoSierra As New claseLogoSierra
+        claLogoSierra.clase_ExhibeLogo()
+        PicLogo.Image = claLogoSierra.clase_picLogo1c
         Try
-            Me.Icon = obtenFoto.clase_icon
+            Me.Icon = claLogoSierra.clase_icon
         Catch ex As Exception
         End Try
 

@@ -31,30 +31,30 @@ Public Class frmCrt_ConsultaGrupos
 
         modStrSort = ""
 
-        Dim frmated As New claseResizeForm 'NUEVO 2014
-        frmated.ResizeForm(Me, mWidht, mHeight)
+        Dim claseFormulario As New claseResizeForm 'NUEVO 2014
+        claseFormulario.ResizeForm(Me, mWidht, mHeight)
 
         ' ResizeGrid takes no argument and works on mGrd, so mGrd must be set before the call.
         mGrd = grdGrupo
-        frmated.ResizeGrid()
+        claseFormulario.ResizeGrid()
 
 
         CenterToScreen()
 
         ' Logo del sistema (esquina inferior izquierda)
-        Dim obtenFoto As New claseLogoSierra
+        Dim claLogoSierra As New claseLogoSierra
 
-        obtenFoto.clase_ExhibeLogo()
+        claLogoSierra.clase_ExhibeLogo()
 
         ' If loading the logo fails, the image from the designer is kept.
         Try
-            PicLogo.Image = obtenFoto.clase_picLogo1c
+            PicLogo.Image = claLogoSierra.clase_picLogo1c
         Catch ex As Exception
 
         End Try
 
         Try
-            Me.Icon = obtenFoto.clase_icon
+            Me.Icon = claLogoSierra.clase_icon
         Catch ex As Exception
 
         End Try

@@ -27,23 +27,23 @@ Public Class frmCrt_ManPrm
     Private Sub frmCrt_ManPrm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Call Leer_Prm()
 
-        Dim oRes As New claseResizeForm
-        oRes.ResizeForm(Me, mWidht, mHeight)
+        Dim claseFormulario As New claseResizeForm
+        claseFormulario.ResizeForm(Me, mWidht, mHeight)
 
         '' para centrar el formulario 
         Me.CenterToScreen()
 
-        Dim mlogo As New claseLogoSierra
-        mlogo.clase_ExhibeLogo()
+        Dim claLogoSierra As New claseLogoSierra
+        claLogoSierra.clase_ExhibeLogo()
         ' Logo and icon failures are ignored, and the form still opens.
         Try
-            PicLogo.Image = mlogo.clase_picLogo1c
+            PicLogo.Image = claLogoSierra.clase_picLogo1c
         Catch ex As Exception
 
         End Try
 
         Try
-            Me.Icon = mlogo.clase_icon
+            Me.Icon = claLogoSierra.clase_icon
         Catch ex As Exception
 
         End Try
@@ -154,17 +154,17 @@ End Sub
 
 Private Sub CompraToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompraToolStripButton1.Click
     Cursor.Current = Cursors.WaitCursor
-    Dim i_frmCrtAutMan As New frmCrt_AltaMovAut
-    i_frmCrtAutMan.ShowDialog()
-    i_frmCrtAutMan.Dispose()
+    Dim frmAut As New frmCrt_AltaMovAut
+    frmAut.ShowDialog()
+    frmAut.Dispose()
     Cursor.Current = Cursors.Default
 End Sub
 
 Private Sub ProgrmarToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProgrmarToolStripButton2.Click
         Cursor.Current = Cursors.WaitCursor
-    Dim i_frmCrtAutPrgTar As New frmCrt_PrgTar
-    i_frmCrtAutPrgTar.ShowDialog()
-    i_frmCrtAutPrgTar.Dispose()
+    Dim frmPrgTar As New frmCrt_PrgTar
+    frmPrgTar.ShowDialog()
+    frmPrgTar.Dispose()
     Cursor.Current = Cursors.Default
 End Sub
 
