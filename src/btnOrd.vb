@@ -153,7 +153,7 @@ Public Class btnOrd
     'Define actividad para bitácora de seguridad
     Dim claRegSeg As New claseRegistraSeguridad
 
-    Private Sub frmVip_AltaClientes_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub btnOrd_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Obtiene la carpeta de programas
         strPf = System.Environment.GetEnvironmentVariable("processor_architecture")
         If strPf = "AMD64" Then

@@ -116,7 +116,7 @@ Public Class frmCrt_AltaMovimientos
     Private datFec As DateTime
     Private Respuesta As Object
 
-    Private Sub FrmVip_Detalle_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCrt_AltaMovimientos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         modStrFiltro = ""
         modStrSort = ""

@@ -20,7 +20,7 @@ Public Class frmCrt_ConsultaGrupos
     Dim davGrupo As New DataView
     Dim datGrupo As New DataTable
 
-    Private Sub frmVip_ConsultaGrupos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCrt_ConsultaGrupos_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The key is cleared first, so a caller that sees an empty key after the form closes knows
         ' no group was chosen.
