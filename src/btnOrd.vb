@@ -1334,8 +1334,8 @@ Public Class btnOrd
             bw.Options.Height = 150
             bw.Options.Width = 150
             bw.Options.Margin = 1
-            Dim bArr As Object = bw.Write(str)
-            bArr.Save(Mid(CurDir, 1, 2) + "\SierraDocs\QRcode_CertSierra.jpg", Imaging.ImageFormat.Png)
+            Dim bmpQr As Bitmap = bw.Write(str)
+            bmpQr.Save(Mid(CurDir, 1, 2) + "\SierraDocs\QRcode_CertSierra.jpg", Imaging.ImageFormat.Png)
         Catch ex As Exception
 
         End Try

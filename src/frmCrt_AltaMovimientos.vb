@@ -45,9 +45,9 @@ Public Class frmCrt_AltaMovimientos
     Private strFiltro As String
     Private intI As Integer
     Private intJ As Integer
-    Private intRenglon As Integer = (-1)
-    Private intCol As Integer = (-1)
-    Private intColAnt As Integer = (-1)
+    Private intRenglon As Integer = -1
+    Private intCol As Integer = -1
+    Private intColAnt As Integer = -1
     Private strColSort As String
     Private bolExisteRegistro As Boolean
     Private decTot(5) As Decimal
@@ -65,8 +65,8 @@ Public Class frmCrt_AltaMovimientos
     Private strFacFin As String
     Private dr1 As DataRow
     Private dr2 As DataRow
-    Private strFacMin As String = ("EXEC dbo.sp_Min_Facturas")
-    Private strFacMax As String = ("EXEC dbo.sp_Max_Facturas")
+    Private strFacMin As String = "EXEC dbo.sp_Min_Facturas"
+    Private strFacMax As String = "EXEC dbo.sp_Max_Facturas"
     Private cmdFac As New SqlClient.SqlCommand()
     Private strFac As String
     Private intFacMin As Integer
@@ -223,13 +223,13 @@ Public Class frmCrt_AltaMovimientos
     Private Sub cnmConCli_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cnmConCli.Click
 
         'leer.
-        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        Cursor.Current = Cursors.WaitCursor
         Dim frmConCliente As New frmCrt_ConsultaCertificados
         frmConCliente.ShowDialog()
         frmConCliente.Dispose()
 
         'limpiar
-        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        Cursor.Current = Cursors.Default
         ' An empty modClaveCer means the lookup dialog closed without a selection.
         If modClaveCer = "" Then
             'sin registro seleccionado
@@ -408,14 +408,14 @@ Public Class frmCrt_AltaMovimientos
 
     End Sub
     Private Sub grdCdx_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.Click
-        If grdCdx.CurrentRowIndex <> (-1) And davCdx.Count > 0 Then
+        If grdCdx.CurrentRowIndex <> -1 And davCdx.Count > 0 Then
             grdCdx.Select(grdCdx.CurrentRowIndex)
         End If
     End Sub
 
     Private Sub grdCdx_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles grdCdx.DoubleClick
 
-        If grdCdx.CurrentRowIndex <> (-1) And davCdx.Count > 0 Then
+        If grdCdx.CurrentRowIndex <> -1 And davCdx.Count > 0 Then
 
             bolExisteMov = True
             grdCdx.Select(grdCdx.CurrentRowIndex)              'selecciona la fila
@@ -710,7 +710,7 @@ Public Class frmCrt_AltaMovimientos
                 Catch ex As Exception
                 End Try
                 ' After the fill, the cursor sits on the last row, the newest in the view's order.
-                If grdCdx.CurrentRowIndex <> (-1) And davCdx.Count > 0 Then
+                If grdCdx.CurrentRowIndex <> -1 And davCdx.Count > 0 Then
                     grdCdx.Select(grdCdx.CurrentRowIndex)
                 End If
 
@@ -875,7 +875,7 @@ Public Class frmCrt_AltaMovimientos
         cmdCdx = New SqlClient.SqlCommand()
         ' Binds the grid to vwCdx's columns through the normal path before any certificate is
         ' chosen. The filter keys on a placeholder certificate.
-        strCdx = "SELECT * FROM vwCdx WHERE aCar > " & Parametro(cmdCdx, CStr(0)) & " AND aCve = " & Parametro(cmdCdx, "xxxx")
+        strCdx = "SELECT * FROM vwCdx WHERE aCar > " & Parametro(cmdCdx, "0") & " AND aCve = " & Parametro(cmdCdx, "xxxx")
         Exhibe_grid()
 
         'txts totales
@@ -977,7 +977,7 @@ Public Class frmCrt_AltaMovimientos
             End If
 
         Catch ex As Exception
-            System.Windows.Forms.MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             dapCli.Dispose()
             dasCli.Dispose()
@@ -1117,13 +1117,13 @@ Public Class frmCrt_AltaMovimientos
     End Function
 
     Private Sub NuevoToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NuevoToolStripButton.Click
-        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        Cursor.Current = Cursors.WaitCursor
 
         Inicializar_filtros()
 
         txtCve.Focus()
 
-        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        Cursor.Current = Cursors.Default
     End Sub
 
     Private Sub BorrarToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BorrarToolStripButton.Click

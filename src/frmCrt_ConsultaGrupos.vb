@@ -111,7 +111,7 @@ Public Class frmCrt_ConsultaGrupos
 
             If dasGrupo IsNot Nothing Then
                 davGrupo = New DataView
-                davGrupo = (dasGrupo.Tables("grdGrupo").DefaultView)
+                davGrupo = dasGrupo.Tables("grdGrupo").DefaultView
                 grdGrupo.DataSource = davGrupo
 
             End If

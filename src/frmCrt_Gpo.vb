@@ -16,7 +16,6 @@ Public Class frmCrt_Gpo
 
 
     Private Sub frmCrt_Gpo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ex As Exception
         Leer_Prm()
         Dim oResize As New claseResizeForm
         oResize.ResizeForm(Me, mWidht, mHeight)
@@ -25,11 +24,11 @@ Public Class frmCrt_Gpo
         oLogo.clase_ExhibeLogo()
         Try
             PicLogo.Image = oLogo.clase_picLogo1c
-        Catch ex
+        Catch ex As Exception
         End Try
         Try
             Me.Icon = oLogo.clase_icon
-        Catch ex
+        Catch ex As Exception
 
         End Try
     End Sub
@@ -53,9 +52,7 @@ Public Class frmCrt_Gpo
         Try
             cnnBDCli.ConnectionString = modstrcnnBDCer
             cnnBDCli.Open()
-            Dim strCveX As String
-            strCveX = "0001"
-            strCli = "SELECT * FROM CerPrm WHERE CerPrm_Cve = " & PreparaStr(strCveX)
+            strCli = "SELECT * FROM CerPrm WHERE CerPrm_Cve = " & PreparaStr("0001")
             cmdCli = New SqlClient.SqlCommand(strCli, cnnBDCli)
             dapCli.SelectCommand = New SqlClient.SqlCommand(strCli, cnnBDCli)
             darCli = cmdCli.ExecuteReader()
