@@ -349,7 +349,7 @@ Public Class btnOrd
                     chkComAut.Checked = CBool(strSta)
 
                     Try
-                        txtImp.Text = Format(darCli.GetDecimal(6), "#,##0.00").ToString
+                        txtImp.Text = Format(darCli.GetDecimal(6), "#,##0.00")
                     Catch ex As Exception
                         txtImp.Text = "0.00"
                     End Try
@@ -366,7 +366,7 @@ Public Class btnOrd
 
         Catch ex As Exception
 
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
@@ -396,7 +396,7 @@ Public Class btnOrd
 
         Catch ex As Exception
 
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             cmdCli.Dispose()
             dapCli.Dispose()
@@ -796,7 +796,7 @@ Public Class btnOrd
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             dapCli.Dispose()
             dasCli.Dispose()
@@ -835,7 +835,7 @@ Public Class btnOrd
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             cmdCdx.Dispose()
             dapCdx.Dispose()
@@ -976,7 +976,7 @@ Public Class btnOrd
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             cmdGpo.Dispose()
             dapGpo.Dispose()
@@ -1091,7 +1091,7 @@ Public Class btnOrd
                 Select Case chkImpTod.Checked
                     Case False
                         If Len(strNumCer) <> 16 Then
-                            strImp = Format(decImp1, "#,##0.00").ToString.Trim()
+                            strImp = Format(decImp1, "#,##0.00").Trim()
                             strImp = StrDup(18 - Len(strImp), " ") + strImp
                             strMsg = strImp + " No es de 16 dígitos"
                             Asignar_Mensaje()
@@ -1130,7 +1130,7 @@ Public Class btnOrd
                     datFec = Now.Date
                 End Try
 
-                strFechaG = Format(datFec, "yyyyMMdd HH:mm:ss").ToString
+                strFechaG = Format(datFec, "yyyyMMdd HH:mm:ss")
 
                 bolError = False
                 Leer_Cliente2()
@@ -1170,7 +1170,7 @@ Public Class btnOrd
             Loop
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             cnnBDCli.Close()
             cnnBDCli.Dispose()
@@ -1262,14 +1262,14 @@ Public Class btnOrd
             strLinea2 = strMsg
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
         Try
             Print(3, strLinea2)
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
 
         PrintLine(3)
@@ -1303,7 +1303,7 @@ Public Class btnOrd
             Catch ex As Exception
                 decImp = 0
             End Try
-            txtImp.Text = Format(decImp, "#,##0.00").ToString()
+            txtImp.Text = Format(decImp, "#,##0.00")
             txtImp.Focus()
         End If
 

@@ -358,7 +358,7 @@ Public Class frmCrt_AltaMovimientos
             End If
 
             ' "##0.00" has no thousands separator; for example, 1500 becomes "1500.00".
-            txtCompra.Text = Format(decCar, "##0.00").ToString
+            txtCompra.Text = Format(decCar, "##0.00")
             TxtConsumo.Focus()
         End If
     End Sub
@@ -393,7 +393,7 @@ Public Class frmCrt_AltaMovimientos
                 txtCompra.Enabled = True
             End If
 
-            TxtConsumo.Text = Format(decAbo, "##0.00").ToString
+            TxtConsumo.Text = Format(decAbo, "##0.00")
             txtCompra.Focus()
         End If
     End Sub
@@ -457,12 +457,12 @@ Public Class frmCrt_AltaMovimientos
                 txtFol.Text = ""
             End Try
             Try
-                txtCompra.Text = Format(CDec(davCdx.Item(intI).Item("aCar")), "#,##0.00").ToString
+                txtCompra.Text = Format(CDec(davCdx.Item(intI).Item("aCar")), "#,##0.00")
             Catch ex As Exception
                 txtCompra.Text = "0.00"
             End Try
             Try
-                TxtConsumo.Text = Format(CDec(davCdx.Item(intI).Item("aAbo")), "#,##0.00").ToString
+                TxtConsumo.Text = Format(CDec(davCdx.Item(intI).Item("aAbo")), "#,##0.00")
             Catch ex As Exception
                 TxtConsumo.Text = "0.00"
             End Try
@@ -516,7 +516,7 @@ Public Class frmCrt_AltaMovimientos
             End Try
             ' The date is sent as yyyyMMdd text; for example, the 5th of March 2021 is sent as
             ' "20210305".
-            strFechaG = Format(dtpFec.Value.Date, "yyyyMMdd").ToString
+            strFechaG = Format(dtpFec.Value.Date, "yyyyMMdd")
             Try
                 strSuc = txtSuc.Text
             Catch ex As Exception
@@ -611,7 +611,7 @@ Public Class frmCrt_AltaMovimientos
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             dapCdx.Dispose()
         End Try
@@ -634,7 +634,7 @@ Public Class frmCrt_AltaMovimientos
             Beep()
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             dapCdx.Dispose()
         End Try
@@ -664,8 +664,8 @@ Public Class frmCrt_AltaMovimientos
         If txtFol.Text <> "" Then
             modMensaje = modMensaje & "  Fol:" & txtFol.Text
         End If
-        modMensaje = modMensaje & "  Compra:" & Format(decCar, "#,##0.00").ToString
-        modMensaje = modMensaje & "  Consumo:" & Format(decAbo, "#,##0.00").ToString
+        modMensaje = modMensaje & "  Compra:" & Format(decCar, "#,##0.00")
+        modMensaje = modMensaje & "  Consumo:" & Format(decAbo, "#,##0.00")
         Try
             ' The audit text is capped at 200 characters. Longer text is cut with Mid from
             ' position 1.
@@ -717,7 +717,7 @@ Public Class frmCrt_AltaMovimientos
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             dapCdx.Dispose()
             dasCdx.Dispose()
@@ -780,9 +780,9 @@ Public Class frmCrt_AltaMovimientos
             ' consumed leaves 379.50.
             decSal = decTotCar - decTotAbo
 
-            lblConsumos.Text = Format(decTotCar, "#,##0.00").ToString
-            lblPuntos.Text = Format(decTotAbo, "#,##0.00").ToString
-            lblSaldo.Text = Format(decSal, "#,##0.00").ToString
+            lblConsumos.Text = Format(decTotCar, "#,##0.00")
+            lblPuntos.Text = Format(decTotAbo, "#,##0.00")
+            lblSaldo.Text = Format(decSal, "#,##0.00")
 
             ' Copies the view into a new table, so the current sort order is lost, and shows the
             ' copy, so the grid and a double-click read the same rows. The cursor is then moved
@@ -834,9 +834,9 @@ Public Class frmCrt_AltaMovimientos
 
             decSal = decTotCar - decTotAbo
 
-            lblConsumos.Text = Format(decTotCar, "#,##0.00").ToString
-            lblPuntos.Text = Format(decTotAbo, "#,##0.00").ToString
-            lblSaldo.Text = Format(decSal, "#,##0.00").ToString
+            lblConsumos.Text = Format(decTotCar, "#,##0.00")
+            lblPuntos.Text = Format(decTotAbo, "#,##0.00")
+            lblSaldo.Text = Format(decSal, "#,##0.00")
 
         End If
 
@@ -977,7 +977,7 @@ Public Class frmCrt_AltaMovimientos
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             dapCli.Dispose()
             dasCli.Dispose()

@@ -167,7 +167,7 @@ Public Class frmCrt_ConsultaGrupos
 
         Catch Excep As Exception
             Cursor.Current = Cursors.Default
-            MessageBox.Show(Excep.Message.ToString)
+            MessageBox.Show(Excep.Message)
         End Try
 
     End Sub

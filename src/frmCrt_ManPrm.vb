@@ -116,7 +116,7 @@ Public Class frmCrt_ManPrm
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString, "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Status", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             cmdCer.Dispose()
