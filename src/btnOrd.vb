@@ -1309,7 +1309,7 @@ Public Class btnOrd
 
     End Sub
     Private Sub txtImp_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtImp.KeyPress
-        If (e.KeyChar = Chr(13) Or e.KeyChar = Chr(9)) Or e.KeyChar = Chr(27) Then
+        If e.KeyChar = Chr(Keys.Enter) Or e.KeyChar = Chr(Keys.Tab) Or e.KeyChar = Chr(Keys.Escape) Then
             e.Handled = True
             Exit Sub
         End If

@@ -1131,19 +1131,19 @@ Public Class frmCrt_AltaMovimientos
         ' Point-of-sale movements need two confirmations before deletion; any No reloads the
         ' certificate without deleting.
         If strSta = "0" Then
-            Respuesta = MessageBox.Show("Este movimiento fué creado en el punto de venta." & Chr(13) & _
-                                        "No se recomienda borrarlo por integridad." & Chr(13) & Chr(13) & _
+            Respuesta = MessageBox.Show("Este movimiento fué creado en el punto de venta." & vbCr & _
+                                        "No se recomienda borrarlo por integridad." & vbCr & vbCr & _
                                         "Confirmar...", _
             "Borrar movimiento...", _
                    MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)
             ' vbYes and DialogResult.Yes share the value 6, so the comparison holds through the
             ' Object variable.
             If Respuesta = vbYes Then
-                Respuesta = MessageBox.Show("Desea borrar movimiento de:" & Chr(13) & _
-                             "Certificado : " & txtCve.Text & "  " & lblNom.Text.Trim & Chr(13) & _
-                             "Fecha   : " & dtpFec.Value.ToShortDateString & Chr(13) & _
-                             "Compra  : " & txtCompra.Text & Chr(13) & _
-                             "Consumo : " & TxtConsumo.Text & Chr(13) & Chr(13) & _
+                Respuesta = MessageBox.Show("Desea borrar movimiento de:" & vbCr & _
+                             "Certificado : " & txtCve.Text & "  " & lblNom.Text.Trim & vbCr & _
+                             "Fecha   : " & dtpFec.Value.ToShortDateString & vbCr & _
+                             "Compra  : " & txtCompra.Text & vbCr & _
+                             "Consumo : " & TxtConsumo.Text & vbCr & vbCr & _
                              "Confirmar...", _
                        "Borrar movimiento...", _
                               MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
@@ -1161,11 +1161,11 @@ Public Class frmCrt_AltaMovimientos
                 Proceso_Borrar2()
             End If
         Else
-            Respuesta = MessageBox.Show("Desea borrar movimiento de:" & Chr(13) & _
-                            "Certificado : " & txtCve.Text & "  " & lblNom.Text.Trim & Chr(13) & _
-                            "Fecha   : " & dtpFec.Value.ToShortDateString & Chr(13) & _
-                            "Compra  : " & txtCompra.Text & Chr(13) & _
-                            "Consumo : " & TxtConsumo.Text & Chr(13) & Chr(13) & _
+            Respuesta = MessageBox.Show("Desea borrar movimiento de:" & vbCr & _
+                            "Certificado : " & txtCve.Text & "  " & lblNom.Text.Trim & vbCr & _
+                            "Fecha   : " & dtpFec.Value.ToShortDateString & vbCr & _
+                            "Compra  : " & txtCompra.Text & vbCr & _
+                            "Consumo : " & TxtConsumo.Text & vbCr & vbCr & _
                             "Confirmar...", _
                       "Borrar movimiento...", _
                              MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
@@ -1209,8 +1209,8 @@ Public Class frmCrt_AltaMovimientos
         ' "0" marks a movement created at the point of sale, which needs explicit confirmation. No
         ' is the default button. Answering No reloads the certificate and drops the edits.
         If strSta = "0" Then
-            Respuesta = MessageBox.Show("Este movimiento fué creado en el punto de venta." & Chr(13) & _
-                                        "No se recomienda modificarlo por integridad." & Chr(13) & Chr(13) & _
+            Respuesta = MessageBox.Show("Este movimiento fué creado en el punto de venta." & vbCr & _
+                                        "No se recomienda modificarlo por integridad." & vbCr & vbCr & _
                                         "Confirmar...", _
             "Modificar movimiento...", _
                    MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2)

@@ -13,7 +13,7 @@ Public Class frmCrt_ConsultaCertificados
         modClaveCer = ""
 
         Exhibe_grid()
-        ToolTip1.SetToolTip(Me.grdCer, "Doble click en registro para insertar" & Chr(13) & "Click en columna para ordenar")
+        ToolTip1.SetToolTip(Me.grdCer, "Doble click en registro para insertar" & vbCr & "Click en columna para ordenar")
 
         Dim claseFormulario As New claseResizeForm
         claseFormulario.ResizeForm(Me, mWidht, mHeight)

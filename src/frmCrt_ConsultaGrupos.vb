@@ -94,7 +94,7 @@ Public Class frmCrt_ConsultaGrupos
     End Sub
 
     Private Sub Tool_tips()
-        ToolTip1.SetToolTip(Me.grdGrupo, "Doble click en registro para insertar" & Chr(13) & "Click en columna para ordenar")
+        ToolTip1.SetToolTip(Me.grdGrupo, "Doble click en registro para insertar" & vbCr & "Click en columna para ordenar")
     End Sub
 
     Private Sub Exhibe_grid()
