@@ -787,7 +787,6 @@ Public Class btnOrd
 
             If Not dasCli Is Nothing Then
 
-                davCli = New DataView()
                 davCli = dasCli.Tables("tabCli").DefaultView
                 ' Without the new-row place, Mono's DataGrid opens no edit cell in an empty view.
                 davCli.AllowNew = False
@@ -1372,7 +1371,6 @@ Public Class btnOrd
                 smtserver.Port = CInt(mPtoSmtp)
                 smtserver.Host = mSvrSmtp
                 smtserver.EnableSsl = bolSsl
-                mailMessage = New System.Net.Mail.MailMessage
                 With mailMessage
                     .From = New System.Net.Mail.MailAddress(mDeEmi)
                     .To.Add(mEmail)

@@ -697,7 +697,6 @@ Public Class frmCrt_AltaMovimientos
             datCdx = dasCdx.Tables("tblGrid")
 
             If Not dasCdx Is Nothing Then
-                davCdx = New DataView
                 davCdx = dasCdx.Tables("tblGrid").DefaultView
                 ' Without the new-row place, Mono's DataGrid opens no edit cell in an empty view.
                 davCdx.AllowNew = False
@@ -972,7 +971,6 @@ Public Class frmCrt_AltaMovimientos
             datCli = dasCli.Tables("tabCli")
             'Depositar en un dataview
             If Not dasCli Is Nothing Then
-                davCli = New DataView
                 davCli = dasCli.Tables("tabCli").DefaultView
             End If
 

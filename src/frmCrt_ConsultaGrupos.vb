@@ -110,7 +110,6 @@ Public Class frmCrt_ConsultaGrupos
             datGrupo = dasGrupo.Tables("grdGrupo")
 
             If dasGrupo IsNot Nothing Then
-                davGrupo = New DataView
                 davGrupo = dasGrupo.Tables("grdGrupo").DefaultView
                 grdGrupo.DataSource = davGrupo
 
