@@ -1318,7 +1318,7 @@ Public Class btnOrd
         End If
     End Sub
 
-    Sub Crear_QrImage(ByVal str As String)
+    Sub Crear_QrImage(ByVal strClave As String)
         'Crea imagen de código de barras QR
         Try
             Kill(Mid(CurDir, 1, 2) + "\SierraDocs\QRcode_CertSierra.jpg")
@@ -1333,7 +1333,7 @@ Public Class btnOrd
             bw.Options.Height = 150
             bw.Options.Width = 150
             bw.Options.Margin = 1
-            Dim bmpQr As Bitmap = bw.Write(str)
+            Dim bmpQr As Bitmap = bw.Write(strClave)
             bmpQr.Save(Mid(CurDir, 1, 2) + "\SierraDocs\QRcode_CertSierra.jpg", Imaging.ImageFormat.Png)
         Catch ex As Exception
 

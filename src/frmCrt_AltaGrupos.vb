@@ -21,8 +21,8 @@ Public Class frmCrt_AltaGrupos
     Private Sub ctxtClaveGrupo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ctxtClaveGrupo.TextChanged
         'Un grupo existente muestra su nombre para modificarlo
         If Len(ctxtClaveGrupo.Text) = 3 Then
-            Dim strDes As Object = Ejecutar("SELECT CerGpo_Des FROM CerGpo WHERE CerGpo_Cve = @Cve", True)
-            If strDes IsNot Nothing AndAlso Not IsDBNull(strDes) Then ctxtNombre.Text = strDes.ToString.Trim
+            Dim objDes As Object = Ejecutar("SELECT CerGpo_Des FROM CerGpo WHERE CerGpo_Cve = @Cve", True)
+            If objDes IsNot Nothing AndAlso Not IsDBNull(objDes) Then ctxtNombre.Text = objDes.ToString.Trim
         End If
     End Sub
 

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Data.SqlClient
-Imports System.data
+Imports System.Data
 
 Public Class frmCrt_ConsultaGrupos
 

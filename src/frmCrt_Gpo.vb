@@ -1,4 +1,4 @@
-Imports System.Data.sqlclient
+Imports System.Data.SqlClient
 Imports dllInstServSierra
 
 Public Class frmCrt_Gpo
