@@ -265,7 +265,7 @@ Public Class btnOrd
     End Sub
     Private Sub grdCli_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles grdCli.MouseClick
         'Evento que sucede al dar clic un renglón del gridview
-        ' (Mono's DataGrid keeps row 0 as current in an empty view, so the count is checked too)
+        'El DataGrid de Mono deja el renglón 0 como actual en una vista vacía: se revisa también la cuenta
         If grdCli.CurrentRowIndex <> -1 And davCli.Count > 0 Then
             grdCli.Select(grdCli.CurrentRowIndex)
             'Rutina para que solo se dispare el evento con clic en celda y no en division de columnas
@@ -788,7 +788,7 @@ Public Class btnOrd
             If Not dasCli Is Nothing Then
 
                 davCli = dasCli.Tables("tabCli").DefaultView
-                ' Without the new-row place, Mono's DataGrid opens no edit cell in an empty view.
+                'Sin el renglón nuevo, el DataGrid de Mono no abre celda de edición en una vista vacía
                 davCli.AllowNew = False
 
                 grdCli.DataSource = davCli
@@ -1277,7 +1277,7 @@ Public Class btnOrd
 
     Private Sub Asignar_Mensaje()
 
-        ' A copy, so that the certificate number itself stays whole for the cardex
+        'Una copia, para que el número de certificado llegue completo al cardex
         Dim strCer As String = strNumCer
         If Len(strCer) > 16 Then
             strCer = Mid(strCer, 1, 16)
