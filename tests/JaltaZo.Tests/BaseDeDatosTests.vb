@@ -5,11 +5,7 @@ Public Class BaseDeDatosTests
     <Fact>
     Public Sub AbrirMuestraLosCertificadosDeLaBaseYSuCuenta()
         Correr(Sub()
-                   Limpiar()
-                   Certificado("2000000000000002", "BETA")
-                   Certificado("1000000000000001", "ALFA")
-                   Dim frm As New btnOrd
-                   frm.Show() : Esperar()
+                   Dim frm = AbrirCertificados("2000000000000002", "BETA", "1000000000000001", "ALFA")
                    Dim vista As DataView = CType(frm.grdCli.DataSource, DataView)
                    Assert.Equal("2", frm.lblReg.Text)
                    Assert.Equal("ALFA", vista(0)("aNom"))

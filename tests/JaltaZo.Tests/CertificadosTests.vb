@@ -190,11 +190,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub UnClicEnElGridCargaEseCertificado()
         Correr(Sub()
-                   Limpiar()
-                   Certificado("1000000000000001", "ALFA")
-                   Certificado("2000000000000002", "BETA")
-                   Dim frm As New btnOrd
-                   frm.Show() : Esperar()
+                   Dim frm = AbrirCertificados("1000000000000001", "ALFA", "2000000000000002", "BETA")
                    frm.grdCli.CurrentRowIndex = 1
                    Evento(frm.grdCli, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 30, 0))
                    Assert.Equal("2000000000000002", frm.txtClaveVip.Text)
@@ -216,11 +212,7 @@ Public Class CertificadosTests
     <Fact>
     Public Sub ConsultarCertificadosCargaElElegido()
         Correr(Sub()
-                   Limpiar()
-                   Certificado("1000000000000001", "ALFA")
-                   Certificado("2000000000000002", "BETA")
-                   Dim frm As New btnOrd
-                   frm.Show() : Esperar()
+                   Dim frm = AbrirCertificados("1000000000000001", "ALFA", "2000000000000002", "BETA")
                    Responder(Sub(f)
                                  Dim c = CType(f, frmCrt_ConsultaCertificados)
                                  Assert.Equal("2", c.lblReg.Text)

@@ -141,9 +141,12 @@ Public Module Pantalla
         Esperar()
     End Sub
 
-    ' btnOrd abierto sobre una base de datos limpia
-    Public Function AbrirCertificados() As JaltaZo.btnOrd
+    ' btnOrd abierto sobre una base de datos limpia con los certificados dados, por pares (clave, nombre)
+    Public Function AbrirCertificados(ParamArray certificados() As String) As JaltaZo.btnOrd
         Limpiar()
+        For i As Integer = 0 To certificados.Length - 2 Step 2
+            Certificado(certificados(i), certificados(i + 1))
+        Next
         Dim frm As New JaltaZo.btnOrd
         frm.Show() : Esperar()
         Return frm
