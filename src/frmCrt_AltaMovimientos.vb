@@ -171,10 +171,8 @@ Public Class frmCrt_AltaMovimientos
 
         Try
             grdCdx.UnSelect(0)
-            ' Selects the grid row of movement intCon. Any failure is ignored.
-            For intJ = 0 To davCdx.Count - 1
-                If CInt(davCdx.Item(intJ).Item("aCon")) = intCon Then grdCdx.Select(intJ)
-            Next
+            ' Any failure is ignored.
+            Seleccionar_Movimiento()
         Catch ex As Exception
         End Try
 
@@ -190,12 +188,18 @@ Public Class frmCrt_AltaMovimientos
 
         Try
             grdCdx.UnSelect(0)
-            For intJ = 0 To davCdx.Count - 1
-                If CInt(davCdx.Item(intJ).Item("aCon")) = intCon Then grdCdx.Select(intJ)
-            Next
+            Seleccionar_Movimiento()
         Catch ex As Exception
         End Try
 
+    End Sub
+
+
+    Private Sub Seleccionar_Movimiento()
+        ' Selects the grid row whose aCon is intCon, wherever the view's order puts it.
+        For intJ = 0 To davCdx.Count - 1
+            If CInt(davCdx.Item(intJ).Item("aCon")) = intCon Then grdCdx.Select(intJ)
+        Next
     End Sub
 
 
